@@ -1,0 +1,167 @@
+''' <summary>
+''' Toggle button drawn one sprite cell at a time. Each click flips pressed, and btn_value is
+''' reported through ref on mouse-up.
+''' </summary>
+Public Class Button
+
+    Private WithEvents pb_draw As PictureBox
+
+    'declare bitmaps and graphics
+    Private bmp_pics, bmp_draw As Bitmap
+    Private gfx_draw As Graphics
+
+    'Declare spots
+    Private pos_npout As Point
+    Private pos_npover As Point
+    Private pos_pout As Point
+    Private pos_pover As Point
+    Private loc_zero As Point
+    ''' <summary>
+    ''' Holds the width in X and the height in Y of one sprite cell. Every source and target
+    ''' rectangle uses it as its size.
+    ''' </summary>
+    Private size_btn As Point
+
+    'declare booleans
+    Private pressed As Boolean
+    Private runPaint As Boolean
+
+    'declare btn_value
+    Private btn_value As Integer
+
+    'Declare Delegate
+    Public Delegate Sub Send(ByVal value As Integer)
+
+    'declare Anonymous function
+    Private ref As Send
+
+    Public Sub Set_Pressed(ByVal bool As Boolean)
+
+        pressed = bool
+
+        ' Clearing first stops transparent pixels of the new cell from showing the previous frame.
+        ' This method never invokes ref.
+        gfx_draw.Clear(Color.White)
+
+        Dim spot1, spot2 As Rectangle
+        spot1 = New Rectangle(pos_npout, size_btn)
+        spot2 = New Rectangle(loc_zero, size_btn)
+        If bool = True Then
+            spot1.Location = pos_pout
+        End If
+
+        gfx_draw.DrawImage(bmp_pics, spot2, spot1, GraphicsUnit.Pixel)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Public Sub Set_X(ByVal val As Integer)
+        ' Picks the sprite column only. For example, size_btn.X 32 and val 3 give X 96. Nothing is
+        ' redrawn here.
+        pos_npout.X = size_btn.X * val
+        pos_npover.X = size_btn.X * val
+        pos_pout.X = size_btn.X * val
+        pos_pover.X = size_btn.X * val
+    End Sub
+
+    Private Sub pb_draw_Paint(ByVal sender As Object, _
+                              ByVal e As System.Windows.Forms.PaintEventArgs) Handles pb_draw.Paint
+
+        ' runPaint makes this a one-shot first draw. Later Paint events leave bmp_draw as the
+        ' mouse handlers drew it.
+        If runPaint = True Then
+
+            Dim SpotOut, SpotOver As Rectangle
+
+            SpotOver = New Rectangle(pos_npout, size_btn)
+            SpotOut = New Rectangle(loc_zero, size_btn)
+
+            If pressed = True Then
+                SpotOver.Location = pos_pout
+            End If
+
+            gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+            pb_draw.Image = bmp_draw
+
+            runPaint = False
+
+        End If
+
+    End Sub
+
+    Private Sub pb_draw_MouseEnter(ByVal sender As Object, _
+                                   ByVal e As System.EventArgs) Handles pb_draw.MouseEnter
+
+        Dim SpotOut, SpotOver As Rectangle
+
+        SpotOver = New Rectangle(pos_npover, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub pb_draw_MouseLeave(ByVal sender As Object, _
+                                   ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
+
+        Dim SpotOver, SpotOut As Rectangle
+
+        SpotOver = New Rectangle(pos_npout, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub pb_draw_MouseDown(ByVal sender As Object, _
+                                  ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseDown
+
+        Dim SpotOver, SpotOut As Rectangle
+
+        SpotOver = New Rectangle(pos_pover, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        ' The toggle happens here, but the value is sent only on mouse-up.
+        If pressed Then
+            pressed = False
+        Else
+            pressed = True
+        End If
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub pb_draw_MouseUp(ByVal sender As Object, _
+                                ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseUp
+
+        Dim SpotOver, SpotOut As Rectangle
+
+        SpotOver = New Rectangle(pos_npover, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        ' The callback runs before the hover redraw, so an exception from it leaves the pos_pover
+        ' cell showing.
+        Set_Value()
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub Set_Value()
+        ' ref must be assigned before the first click, because Invoke on Nothing throws
+        ' NullReferenceException.
+        ref.Invoke(btn_value)
+    End Sub
+
+End Class

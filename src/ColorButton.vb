@@ -1,0 +1,156 @@
+''' <summary>
+''' Colour swatch button. The sprite cell is the frame and btn_color is filled inside it. btn_value
+''' is reported on mouse-down.
+''' </summary>
+Public Class ColorButton
+
+    'add events
+    Private WithEvents pb_draw As PictureBox
+
+    'declare bitmaps and graphics objects
+    Private bmp_pics, bmp_draw As Bitmap
+    Private gfx_draw As Graphics
+
+    'declare spots
+    Private pos_npout As Point
+    Private pos_npover As Point
+    Private pos_pout As Point
+    Private pos_pover As Point
+    Private loc_zero As Point
+    Private size_btn As Point
+
+    'declare booleans
+    Private pressed As Boolean
+    Private runPaint As Boolean
+
+    'declare foreach values
+    Private btn_value As Integer
+
+    Private btn_color As Color
+
+    'Declare delegate
+    Public Delegate Sub Send(ByVal value As Integer)
+
+    'Declare anonymous function
+    Private ref As Send
+
+    Public Sub ChangeColor(ByVal clr As Color)
+
+        ' Only the picture changes here, and ref is not invoked.
+        btn_color = clr
+
+        Dim SpotOut, SpotOver As Rectangle
+
+        SpotOver = New Rectangle(pos_npout, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        ' The swatch covers pixels 7 to 24 on both axes, so it reaches past a cell smaller than 25
+        ' pixels. It is refilled after every DrawImage because copying the cell overwrites it.
+        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub pb_draw_Paint(ByVal sender As Object, _
+                              ByVal e As System.Windows.Forms.PaintEventArgs) Handles pb_draw.Paint
+
+        If runPaint = True Then
+
+            Dim SpotOut, SpotOver As Rectangle
+
+            SpotOver = New Rectangle(pos_npout, size_btn)
+            SpotOut = New Rectangle(loc_zero, size_btn)
+
+            If pressed = True Then
+                SpotOver.Location = pos_pout
+            End If
+
+            gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+            gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+
+            pb_draw.Image = bmp_draw
+
+            runPaint = False
+
+        End If
+
+    End Sub
+
+    Private Sub pb_draw_MouseEnter(ByVal sender As Object, _
+                                   ByVal e As System.EventArgs) Handles pb_draw.MouseEnter
+
+        Dim SpotOut, SpotOver As Rectangle
+
+        SpotOver = New Rectangle(pos_npover, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub pb_draw_MouseLeave(ByVal sender As Object, _
+                                   ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
+
+        Dim SpotOver, SpotOut As Rectangle
+
+        SpotOver = New Rectangle(pos_npout, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub pb_draw_MouseDown(ByVal sender As Object, _
+                                  ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseDown
+
+        Dim SpotOver, SpotOut As Rectangle
+
+        SpotOver = New Rectangle(pos_npout, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        ' The value goes out on mouse-down, before the redraw. The mouse never changes pressed, so
+        ' the pos_npout cell is always shown.
+        Set_Value()
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub pb_draw_MouseUp(ByVal sender As Object, _
+                                ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseUp
+
+        Dim SpotOver, SpotOut As Rectangle
+
+        SpotOver = New Rectangle(pos_npout, size_btn)
+        SpotOut = New Rectangle(loc_zero, size_btn)
+
+        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+
+        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+
+        pb_draw.Image = bmp_draw
+
+    End Sub
+
+    Private Sub Set_Value()
+        ' Throws NullReferenceException if ref was never assigned.
+        ref.Invoke(btn_value)
+    End Sub
+
+End Class
