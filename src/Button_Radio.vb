@@ -37,6 +37,31 @@ Public Class Button_Radio
     Private ref As Send
 
     ''' <summary>
+    ''' Hands in the PictureBox to draw into, the sprite sheet, its four cells in the order of the
+    ''' fields, the cell size and the value that callback receives. The first Paint draws the cell.
+    ''' friends holds the other buttons of the group, not this one.
+    ''' </summary>
+    Public Sub Setup(ByRef pb As PictureBox, ByRef bmp As Bitmap, _
+                     ByVal npout As Point, ByVal npover As Point, ByVal pout As Point, ByVal pover As Point, _
+                     ByVal size As Point, ByVal value As Integer, ByVal callback As Send, _
+                     ByRef friends As Collection)
+        pb_draw = pb
+        bmp_pics = bmp
+        pos_npout = npout
+        pos_npover = npover
+        pos_pout = pout
+        pos_pover = pover
+        size_btn = size
+        btn_value = value
+        ref = callback
+        radio_collection = friends
+
+        bmp_draw = New Bitmap(size_btn.X, size_btn.Y)
+        gfx_draw = Graphics.FromImage(bmp_draw)
+        runPaint = True
+    End Sub
+
+    ''' <summary>
     ''' Unlike Button.Set_X, this redraws at once in the current pressed state. For example,
     ''' size_btn.X 32 and value 2 give X 64.
     ''' </summary>
