@@ -34,20 +34,19 @@ Public Class ExampleForm
             Next
         End Using
         Dim cell As New Point(32, 32)
+        Dim npout As New Point(0, 0), npover As New Point(0, 32), pout As New Point(0, 64), pover As New Point(0, 96)
 
-        toggle.Setup(AddBox(10), sheet, New Point(0, 0), New Point(0, 32), New Point(0, 64), New Point(0, 96), _
-                     cell, 1, AddressOf ShowValue)
+        toggle.Setup(AddBox(10), sheet, npout, npover, pout, pover, cell, 1, AddressOf ShowValue)
         For i As Integer = 0 To 2
             Dim friends As New Collection()
             For Each other As Button_Radio In radios
                 If other IsNot radios(i) Then friends.Add(other)
             Next
-            radios(i).Setup(AddBox(60 + 40 * i), sheet, New Point(0, 0), New Point(0, 32), New Point(0, 64), _
-                            New Point(0, 96), cell, 10 + i, AddressOf ShowValue, friends)
+            radios(i).Setup(AddBox(60 + 40 * i), sheet, npout, npover, pout, pover, cell, 10 + i, _
+                            AddressOf ShowValue, friends)
         Next
         radios(0).PressButton()
-        swatch.Setup(AddBox(190), sheet, New Point(0, 0), New Point(0, 32), New Point(0, 64), New Point(0, 96), _
-                     cell, 100, AddressOf ShowValue)
+        swatch.Setup(AddBox(190), sheet, npout, npover, pout, pover, cell, 100, AddressOf ShowValue)
         swatch.ChangeColor(Color.Black)
 
         lbl.SetBounds(10, 50, 280, 20)
