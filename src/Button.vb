@@ -120,6 +120,10 @@ Public Class Button
         SpotOver = New Rectangle(pos_npover, size_btn)
         SpotOut = New Rectangle(loc_zero, size_btn)
 
+        If pressed Then
+            SpotOver.Location = pos_pover
+        End If
+
         gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
@@ -133,6 +137,10 @@ Public Class Button
 
         SpotOver = New Rectangle(pos_npout, size_btn)
         SpotOut = New Rectangle(loc_zero, size_btn)
+
+        If pressed Then
+            SpotOver.Location = pos_pout
+        End If
 
         gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
 
@@ -172,6 +180,10 @@ Public Class Button
         ' The callback runs before the hover redraw, so an exception from it leaves the pos_pover
         ' cell showing.
         Set_Value()
+
+        If pressed Then
+            SpotOver.Location = pos_pover
+        End If
 
         gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
 

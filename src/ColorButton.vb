@@ -69,7 +69,9 @@ Public Class ColorButton
 
         ' The swatch covers pixels 7 to 24 on both axes, so it reaches past a cell smaller than 25
         ' pixels. It is refilled after every DrawImage because copying the cell overwrites it.
-        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+        Using brush As New SolidBrush(btn_color)
+            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
+        End Using
 
         pb_draw.Image = bmp_draw
 
@@ -91,7 +93,9 @@ Public Class ColorButton
 
             gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
 
-            gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+            Using brush As New SolidBrush(btn_color)
+                gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
+            End Using
 
             pb_draw.Image = bmp_draw
 
@@ -111,7 +115,9 @@ Public Class ColorButton
 
         gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
 
-        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+        Using brush As New SolidBrush(btn_color)
+            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
+        End Using
 
         pb_draw.Image = bmp_draw
 
@@ -127,7 +133,9 @@ Public Class ColorButton
 
         gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
 
-        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+        Using brush As New SolidBrush(btn_color)
+            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
+        End Using
 
         pb_draw.Image = bmp_draw
 
@@ -147,7 +155,9 @@ Public Class ColorButton
 
         gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
 
-        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+        Using brush As New SolidBrush(btn_color)
+            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
+        End Using
 
         pb_draw.Image = bmp_draw
 
@@ -163,7 +173,9 @@ Public Class ColorButton
 
         gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
 
-        gfx_draw.FillRectangle(New SolidBrush(btn_color), 7, 7, 18, 18)
+        Using brush As New SolidBrush(btn_color)
+            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
+        End Using
 
         pb_draw.Image = bmp_draw
 

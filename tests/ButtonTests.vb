@@ -23,6 +23,23 @@ Public Class ButtonTests
     End Sub
 
     <Fact>
+    Public Sub ToggledOnShowsThePressedCellsUntilToggledOff()
+        pb.Down()
+        pb.Up()
+        Assert.Equal(CellColor(0, 3), Shown(pb))
+        pb.PointerOut()
+        Assert.Equal(CellColor(0, 2), Shown(pb))
+        pb.PointerIn()
+        Assert.Equal(CellColor(0, 3), Shown(pb))
+
+        pb.Down()
+        pb.Up()
+        Assert.Equal(CellColor(0, 1), Shown(pb))
+        pb.PointerOut()
+        Assert.Equal(CellColor(0, 0), Shown(pb))
+    End Sub
+
+    <Fact>
     Public Sub SetPressedShowsThePressedCellAndSetXMovesToAnotherColumn()
         btn.Set_Pressed(True)
         Assert.Equal(CellColor(0, 2), Shown(pb))

@@ -44,6 +44,14 @@ Public Class TestBox
         OnMouseUp(New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
     End Sub
 
+    Public Sub PointerIn()
+        OnMouseEnter(EventArgs.Empty)
+    End Sub
+
+    Public Sub PointerOut()
+        OnMouseLeave(EventArgs.Empty)
+    End Sub
+
     Public Sub FirstPaint()
         OnPaint(New PaintEventArgs(Graphics.FromImage(New Bitmap(1, 1)), New Rectangle(0, 0, 1, 1)))
     End Sub
