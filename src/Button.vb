@@ -64,14 +64,14 @@ Public Class Button
         ' This method never invokes ref.
         gfx_draw.Clear(Color.White)
 
-        Dim spot1, spot2 As Rectangle
-        spot1 = New Rectangle(pos_npout, size_btn)
-        spot2 = New Rectangle(loc_zero, size_btn)
+        Dim SpotPics, SpotDraw As Rectangle
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
         If bool = True Then
-            spot1.Location = pos_pout
+            SpotPics.Location = pos_pout
         End If
 
-        gfx_draw.DrawImage(bmp_pics, spot2, spot1, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
 
@@ -93,16 +93,16 @@ Public Class Button
         ' mouse handlers drew it.
         If runPaint = True Then
 
-            Dim SpotOut, SpotOver As Rectangle
+            Dim SpotDraw, SpotPics As Rectangle
 
-            SpotOver = New Rectangle(pos_npout, size_btn)
-            SpotOut = New Rectangle(loc_zero, size_btn)
+            SpotPics = New Rectangle(pos_npout, size_btn)
+            SpotDraw = New Rectangle(loc_zero, size_btn)
 
             If pressed = True Then
-                SpotOver.Location = pos_pout
+                SpotPics.Location = pos_pout
             End If
 
-            gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
             pb_draw.Image = bmp_draw
 
@@ -115,16 +115,16 @@ Public Class Button
     Private Sub pb_draw_MouseEnter(ByVal sender As Object, _
                                    ByVal e As System.EventArgs) Handles pb_draw.MouseEnter
 
-        Dim SpotOut, SpotOver As Rectangle
+        Dim SpotDraw, SpotPics As Rectangle
 
-        SpotOver = New Rectangle(pos_npover, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npover, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         If pressed Then
-            SpotOver.Location = pos_pover
+            SpotPics.Location = pos_pover
         End If
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
 
@@ -133,16 +133,16 @@ Public Class Button
     Private Sub pb_draw_MouseLeave(ByVal sender As Object, _
                                    ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_npout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         If pressed Then
-            SpotOver.Location = pos_pout
+            SpotPics.Location = pos_pout
         End If
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
 
@@ -151,10 +151,10 @@ Public Class Button
     Private Sub pb_draw_MouseDown(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseDown
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_pover, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_pover, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         ' The toggle happens here, but the value is sent only on mouse-up.
         If pressed Then
@@ -163,7 +163,7 @@ Public Class Button
             pressed = True
         End If
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
 
@@ -172,20 +172,20 @@ Public Class Button
     Private Sub pb_draw_MouseUp(ByVal sender As Object, _
                                 ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseUp
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_npover, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npover, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         ' The callback runs before the hover redraw, so an exception from it leaves the pos_pover
         ' cell showing.
         Set_Value()
 
         If pressed Then
-            SpotOver.Location = pos_pover
+            SpotPics.Location = pos_pover
         End If
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
 

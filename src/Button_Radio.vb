@@ -71,16 +71,16 @@ Public Class Button_Radio
         pos_pout.X = size_btn.X * value
         pos_pover.X = size_btn.X * value
 
-        Dim SpotOut, SpotOver As Rectangle
+        Dim SpotDraw, SpotPics As Rectangle
 
-        SpotOver = New Rectangle(pos_npout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         If pressed Then
-            SpotOver.Location = pos_pout
+            SpotPics.Location = pos_pout
         End If
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
         pb_draw.Image = bmp_draw
 
     End Sub
@@ -90,16 +90,16 @@ Public Class Button_Radio
 
         If runPaint = True Then
 
-            Dim SpotOut, SpotOver As Rectangle
+            Dim SpotDraw, SpotPics As Rectangle
 
-            SpotOver = New Rectangle(pos_npout, size_btn)
-            SpotOut = New Rectangle(loc_zero, size_btn)
+            SpotPics = New Rectangle(pos_npout, size_btn)
+            SpotDraw = New Rectangle(loc_zero, size_btn)
 
             If pressed = True Then
-                SpotOver.Location = pos_pout
+                SpotPics.Location = pos_pout
             End If
 
-            gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
             pb_draw.Image = bmp_draw
 
@@ -112,17 +112,17 @@ Public Class Button_Radio
     Private Sub pb_draw_MouseEnter(ByVal sender As Object, _
                                    ByVal e As System.EventArgs) Handles pb_draw.MouseEnter
 
-        Dim SpotOut, SpotOver As Rectangle
+        Dim SpotDraw, SpotPics As Rectangle
 
-        SpotOver = New Rectangle(pos_npover, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npover, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         ' While pressed, hover uses the pos_pover cell so the pressed look stays.
         If pressed Then
-            SpotOver.Location = pos_pover
+            SpotPics.Location = pos_pover
         End If
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
 
@@ -131,16 +131,16 @@ Public Class Button_Radio
     Private Sub pb_draw_MouseLeave(ByVal sender As Object, _
                                    ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_npout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         If pressed Then
-            SpotOver.Location = pos_pout
+            SpotPics.Location = pos_pout
         End If
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         pb_draw.Image = bmp_draw
 
@@ -149,10 +149,10 @@ Public Class Button_Radio
     Private Sub pb_draw_MouseDown(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseDown
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_pover, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_pover, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         If pressed = True Then
 
@@ -168,7 +168,7 @@ Public Class Button_Radio
             ' pressed is checked again because ResetRadio clears it. If this button is in
             ' radio_collection, ResetFriends unpresses it and the pressed-over cell is not drawn.
             If pressed Then
-                gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+                gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
                 pb_draw.Image = bmp_draw
             End If
         End If
@@ -192,10 +192,10 @@ Public Class Button_Radio
 
     Public Sub ManualPress()
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_pout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_pout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         ' The value is sent even when the button is already pressed, and before the other buttons
         ' are reset.
@@ -206,7 +206,7 @@ Public Class Button_Radio
 
             pressed = True
             ResetFriends()
-            gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
             pb_draw.Image = bmp_draw
         End If
 
@@ -214,16 +214,16 @@ Public Class Button_Radio
 
     Public Sub ResetRadio()
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_npout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         ' Only a pressed button redraws, and no value is sent.
         If Not pressed Then
         Else
             pressed = False
-            gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
             pb_draw.Image = bmp_draw
         End If
 
@@ -235,17 +235,17 @@ Public Class Button_Radio
     ''' </summary>
     Public Sub PressButton()
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_pout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_pout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         If pressed Then
         Else
             pressed = True
             ResetFriends()
 
-            gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
             pb_draw.Image = bmp_draw
         End If
 

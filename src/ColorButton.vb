@@ -60,12 +60,12 @@ Public Class ColorButton
         ' Only the picture changes here, and ref is not invoked.
         btn_color = clr
 
-        Dim SpotOut, SpotOver As Rectangle
+        Dim SpotDraw, SpotPics As Rectangle
 
-        SpotOver = New Rectangle(pos_npout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         ' The swatch covers pixels 7 to 24 on both axes, so it reaches past a cell smaller than 25
         ' pixels. It is refilled after every DrawImage because copying the cell overwrites it.
@@ -82,16 +82,16 @@ Public Class ColorButton
 
         If runPaint = True Then
 
-            Dim SpotOut, SpotOver As Rectangle
+            Dim SpotDraw, SpotPics As Rectangle
 
-            SpotOver = New Rectangle(pos_npout, size_btn)
-            SpotOut = New Rectangle(loc_zero, size_btn)
+            SpotPics = New Rectangle(pos_npout, size_btn)
+            SpotDraw = New Rectangle(loc_zero, size_btn)
 
             If pressed = True Then
-                SpotOver.Location = pos_pout
+                SpotPics.Location = pos_pout
             End If
 
-            gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+            gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
             Using brush As New SolidBrush(btn_color)
                 gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
@@ -108,12 +108,12 @@ Public Class ColorButton
     Private Sub pb_draw_MouseEnter(ByVal sender As Object, _
                                    ByVal e As System.EventArgs) Handles pb_draw.MouseEnter
 
-        Dim SpotOut, SpotOver As Rectangle
+        Dim SpotDraw, SpotPics As Rectangle
 
-        SpotOver = New Rectangle(pos_npover, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npover, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         Using brush As New SolidBrush(btn_color)
             gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
@@ -126,12 +126,12 @@ Public Class ColorButton
     Private Sub pb_draw_MouseLeave(ByVal sender As Object, _
                                    ByVal e As System.EventArgs) Handles pb_draw.MouseLeave
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_npout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         Using brush As New SolidBrush(btn_color)
             gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
@@ -144,16 +144,16 @@ Public Class ColorButton
     Private Sub pb_draw_MouseDown(ByVal sender As Object, _
                                   ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseDown
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_npout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
         ' The value goes out on mouse-down, before the redraw. The mouse never changes pressed, so
         ' the pos_npout cell is always shown.
         Set_Value()
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         Using brush As New SolidBrush(btn_color)
             gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
@@ -166,12 +166,12 @@ Public Class ColorButton
     Private Sub pb_draw_MouseUp(ByVal sender As Object, _
                                 ByVal e As System.Windows.Forms.MouseEventArgs) Handles pb_draw.MouseUp
 
-        Dim SpotOver, SpotOut As Rectangle
+        Dim SpotPics, SpotDraw As Rectangle
 
-        SpotOver = New Rectangle(pos_npout, size_btn)
-        SpotOut = New Rectangle(loc_zero, size_btn)
+        SpotPics = New Rectangle(pos_npout, size_btn)
+        SpotDraw = New Rectangle(loc_zero, size_btn)
 
-        gfx_draw.DrawImage(bmp_pics, SpotOut, SpotOver, GraphicsUnit.Pixel)
+        gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
         Using brush As New SolidBrush(btn_color)
             gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
