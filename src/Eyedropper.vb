@@ -14,8 +14,7 @@ Public Class Eyedropper
     Public Function ClickProcedure(ByRef pnt As Point)
         ' pnt is in bmp_draw pixels, and GetPixel throws ArgumentOutOfRangeException for a point
         ' outside the bitmap. The Color is returned as Object.
-        Dim clr As Color = bmp_draw.GetPixel(pnt.X, pnt.Y)
-        Return clr
+        Return bmp_draw.GetPixel(pnt.X, pnt.Y)
     End Function
 
 End Class
