@@ -22,7 +22,7 @@ Public Class Button_Radio
     'Declare booleans
     Private pressed As Boolean
 
-    'declare facts
+    'declare friends
     Private radio_collection As Collection
 
     'Declare runpaint
