@@ -69,9 +69,7 @@ Public Class ColorButton
 
         ' The swatch covers pixels 7 to 24 on both axes, so it reaches past a cell smaller than 25
         ' pixels. It is refilled after every DrawImage because copying the cell overwrites it.
-        Using brush As New SolidBrush(btn_color)
-            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
-        End Using
+        FillSwatch()
 
         pb_draw.Image = bmp_draw
 
@@ -93,9 +91,7 @@ Public Class ColorButton
 
             gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
-            Using brush As New SolidBrush(btn_color)
-                gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
-            End Using
+            FillSwatch()
 
             pb_draw.Image = bmp_draw
 
@@ -115,9 +111,7 @@ Public Class ColorButton
 
         gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
-        Using brush As New SolidBrush(btn_color)
-            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
-        End Using
+        FillSwatch()
 
         pb_draw.Image = bmp_draw
 
@@ -133,9 +127,7 @@ Public Class ColorButton
 
         gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
-        Using brush As New SolidBrush(btn_color)
-            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
-        End Using
+        FillSwatch()
 
         pb_draw.Image = bmp_draw
 
@@ -155,9 +147,7 @@ Public Class ColorButton
 
         gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
-        Using brush As New SolidBrush(btn_color)
-            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
-        End Using
+        FillSwatch()
 
         pb_draw.Image = bmp_draw
 
@@ -173,12 +163,16 @@ Public Class ColorButton
 
         gfx_draw.DrawImage(bmp_pics, SpotDraw, SpotPics, GraphicsUnit.Pixel)
 
-        Using brush As New SolidBrush(btn_color)
-            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
-        End Using
+        FillSwatch()
 
         pb_draw.Image = bmp_draw
 
+    End Sub
+
+    Private Sub FillSwatch()
+        Using brush As New SolidBrush(btn_color)
+            gfx_draw.FillRectangle(brush, 7, 7, 18, 18)
+        End Using
     End Sub
 
     Private Sub Set_Value()
